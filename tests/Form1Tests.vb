@@ -1,0 +1,127 @@
+''' <summary>
+''' The jobs of LDC32 GUI, through Form1 as the program shows it, with stubs/ on PATH and a folder
+''' of each test's own as the working folder.
+''' </summary>
+<TestFixture>
+Public Class Form1Tests
+    Private Shared ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
+    Private folder As String
+    Private form As Form1
+
+    <OneTimeSetUp>
+    Public Sub PutStubsOnPath()
+        Environment.SetEnvironmentVariable("PATH", IO.Path.Combine(Root, "stubs") & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
+    <SetUp>
+    Public Sub WorkInOwnFolder()
+        folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
+        Environment.CurrentDirectory = folder
+    End Sub
+
+    <TearDown>
+    Public Sub DropForm()
+        If form IsNot Nothing Then form.Dispose()
+        form = Nothing
+    End Sub
+
+    Private Sub ShowForm()
+        form = New Form1()
+        form.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Runs an action that opens modal windows, answers each one (closes it when no answer is
+    ''' given) and gives the windows that were shown.
+    ''' </summary>
+    Private Function Answering(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of Form)
+        Dim shown As New List(Of Form)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each open In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                    shown.Add(open)
+                    If answer Is Nothing Then open.Close() Else answer(open)
+                Next
+            End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Dispose()
+        End Try
+        Return shown
+    End Function
+
+    Private Shared Function MessageOf(box As Form) As String
+        Return box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
+    End Function
+
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        Dim watch = Stopwatch.StartNew()
+        Do Until condition() OrElse watch.Elapsed.TotalSeconds > 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    <Test>
+    Public Sub StartOpensTheWindowAndMakesInitAndDump()
+        Dim program = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "LDC32.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = folder})
+        Try
+            WaitFor(Function() IO.Directory.Exists("init") AndAlso IO.Directory.Exists("dump") AndAlso WindowNames().Contains("""LDC32 GUI"""))
+            Assert.That(WindowNames(), Does.Contain("""LDC32 GUI"""))
+            Assert.That(IO.Directory.Exists("init") AndAlso IO.Directory.Exists("dump"))
+            Assert.That(program.HasExited, [Is].False)
+        Finally
+            If Not program.HasExited Then program.Kill()
+        End Try
+    End Sub
+
+    Private Shared Function WindowNames() As String
+        Dim info = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return info.StandardOutput.ReadToEnd()
+    End Function
+
+    <Test>
+    Public Sub DriveListHoldsEachDriveAndChecksOneAtATime()
+        ShowForm()
+        Dim drives = IO.DriveInfo.GetDrives().Select(Function(d) d.Name & " " & d.DriveType.ToString())
+        Assert.That(form.CheckedListBox1.Items, [Is].EqualTo(drives))
+
+        form.CheckedListBox1.Items.Add("E:\ Removable")
+        Dim mouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        mouseDown.Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Assert.That(form.CheckedListBox1.CheckedIndices, [Is].EqualTo({0}))
+
+        form.CheckedListBox1.SetItemChecked(form.CheckedListBox1.Items.Count - 1, True)
+        Assert.That(form.CheckedListBox1.CheckedIndices, [Is].EqualTo({form.CheckedListBox1.Items.Count - 1}))
+
+        mouseDown.Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        mouseDown.Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Assert.That(form.CheckedListBox1.CheckedIndices, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub DiscNumberBoxRefusesNonNumbersAndWarnsOutOfRange()
+        ShowForm()
+        Dim shown = Answering(Sub() form.TextBox1.Text = "x")
+        Assert.That(MessageOf(shown.First()), [Is].EqualTo("Only numerical values between 2 and 255 accepted"))
+        Assert.That(form.TextBox1.Text, [Is].Empty)
+
+        shown = Answering(Sub() form.TextBox1.Text = "256")
+        Assert.That(shown.Select(AddressOf MessageOf), [Is].EqualTo({"Logical Disc Numbers must be between 2 and 255"}))
+        Assert.That(form.TextBox1.Text, [Is].EqualTo("256"))
+
+        Assert.That(Answering(Sub() form.TextBox1.Text = "2"), [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub AboutShowsItsFourLines()
+        ShowForm()
+        Dim shown = Answering(AddressOf form.AboutToolStripMenuItem.PerformClick).Single()
+        Assert.That(shown.Text, [Is].EqualTo("About LDC32 Windows GUI"))
+        Assert.That(MessageOf(shown).Split({Environment.NewLine}, StringSplitOptions.None), [Is].EqualTo({
+            "LDC32 Windows GUI for Interface 1 Bis.", "Licensed under GPL.", "Programmed by Sample Developer 2018.", "LDC32.exe binary by Tool Author."}))
+    End Sub
+End Class
