@@ -74,7 +74,7 @@ Public Class Form1
 
         Else
 
-            Dim cardlocation As String = CheckedListBox1.SelectedItem.ToString()
+            Dim cardlocation As String = CheckedListBox1.CheckedItems(0).ToString()
             ' Keeps only the first two characters of the list entry, the drive letter and colon.
             ' For example, "E:\ Removable" becomes "E:", which is passed to ldc32.exe as the card
             ' location.
@@ -113,7 +113,7 @@ Public Class Form1
             ' "C:\Games\Folder Selection." becomes "C:\Games".
             sourcefolder = sourcefolder.Substring(0, sourcefolder.Length - 18)
 
-            Dim cardlocation As String = CheckedListBox1.SelectedItem.ToString()
+            Dim cardlocation As String = CheckedListBox1.CheckedItems(0).ToString()
             cardlocation = cardlocation.Remove(2, Len(cardlocation) - 2)
             ' Quotes keep a source folder containing spaces as one argument. The disc number is
             ' passed exactly as typed.
@@ -156,7 +156,7 @@ Public Class Form1
 
         Else
 
-            Dim cardlocation As String = CheckedListBox1.SelectedItem.ToString()
+            Dim cardlocation As String = CheckedListBox1.CheckedItems(0).ToString()
             cardlocation = cardlocation.Remove(2, Len(cardlocation) - 2)
             action = ("ldc32.exe dump 0 8 " + cardlocation)
             System.Diagnostics.Process.Start("CMD", "/c" + action)

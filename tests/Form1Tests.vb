@@ -23,6 +23,8 @@ Public Class Form1Tests
     Public Sub DropForm()
         If form IsNot Nothing Then form.Dispose()
         form = Nothing
+        Environment.CurrentDirectory = Root
+        IO.Directory.Delete(folder, True)
     End Sub
 
     Private Sub ShowForm()
@@ -123,5 +125,64 @@ Public Class Form1Tests
         Assert.That(shown.Text, [Is].EqualTo("About LDC32 Windows GUI"))
         Assert.That(MessageOf(shown).Split({Environment.NewLine}, StringSplitOptions.None), [Is].EqualTo({
             "LDC32 Windows GUI for Interface 1 Bis.", "Licensed under GPL.", "Programmed by Sample Developer 2018.", "LDC32.exe binary by Tool Author."}))
+    End Sub
+
+    Private Sub ShowFormWithCardChecked()
+        ShowForm()
+        form.CheckedListBox1.Items.Add("E:\ Removable")
+        form.CheckedListBox1.SetItemChecked(form.CheckedListBox1.Items.Count - 1, True)
+    End Sub
+
+    Private Shared Function Received() As String
+        WaitFor(Function() IO.File.Exists("ldc32.log"))
+        Return IO.File.ReadAllText("ldc32.log").TrimEnd()
+    End Function
+
+    <Test>
+    Public Sub InitializeRunsLdc32InitOnTheCheckedDrive()
+        ShowForm()
+        Dim shown = Answering(AddressOf form.InitCard.PerformClick)
+        Assert.That(shown.Select(AddressOf MessageOf), [Is].EqualTo({"Please choose SD card drive"}))
+        Assert.That(form.action, [Is].Null)
+
+        form.Dispose()
+        ShowFormWithCardChecked()
+        form.InitCard.PerformClick()
+        Assert.That(Received(), [Is].EqualTo("init 1 8 E:"))
+    End Sub
+
+    <Test>
+    Public Sub InitializeTakesTheCheckedDriveNotTheSelectedOne()
+        ShowFormWithCardChecked()
+        form.CheckedListBox1.SelectedIndex = 0
+        form.InitCard.PerformClick()
+        Assert.That(Received(), [Is].EqualTo("init 1 8 E:"))
+    End Sub
+
+    <Test>
+    Public Sub FolderToCardCopiesTheChosenFolderAsTheDiscNumber()
+        ShowFormWithCardChecked()
+        Dim shown = Answering(AddressOf form.CopyToCard.PerformClick)
+        Assert.That(shown.Select(AddressOf MessageOf), [Is].EqualTo({"Please enter Logical Disc Number / choose SD card drive"}))
+
+        form.TextBox1.Text = "7"
+        shown = Answering(AddressOf form.CopyToCard.PerformClick)
+        Assert.That(shown.Single().Text, [Is].EqualTo("Please Select folder"))
+        Assert.That(form.action, [Is].Null)
+
+        Dim source = IO.Directory.CreateDirectory(IO.Path.Combine(folder, "My  Games")).FullName
+        Answering(AddressOf form.CopyToCard.PerformClick,
+                  Sub(dialog)
+                      dialog.ActiveControl.Text = IO.Path.Combine(source, "Folder Selection.")
+                      dialog.AcceptButton.PerformClick()
+                  End Sub)
+        Assert.That(Received(), [Is].EqualTo(source & " 7 8 E:"))
+    End Sub
+
+    <Test>
+    Public Sub CardToImageRunsLdc32Dump()
+        ShowFormWithCardChecked()
+        form.CardToImage.PerformClick()
+        Assert.That(Received(), [Is].EqualTo("dump 0 8 E:"))
     End Sub
 End Class
