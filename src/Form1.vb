@@ -171,12 +171,10 @@ Public Class Form1
         If e.CloseReason = CloseReason.UserClosing Then
 
             Shell("CMD /c rd init")
-            Application.Exit()
 
         Else
 
             Shell("CMD /c rd init")
-            Application.Exit()
 
         End If
 

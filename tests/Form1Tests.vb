@@ -67,12 +67,25 @@ Public Class Form1Tests
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Starts the built LDC32.exe as a user does, and gives it once its window is open.
+    ''' </summary>
+    Private Function StartProgram() As Process
+        Dim program = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "LDC32.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = folder})
+        WaitFor(Function() IO.Directory.Exists("init") AndAlso IO.Directory.Exists("dump") AndAlso Xdotool("search --name ""^LDC32 GUI$""") <> "")
+        Return program
+    End Function
+
+    Private Shared Function Xdotool(arguments As String) As String
+        Dim tool = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Return tool.StandardOutput.ReadToEnd()
+    End Function
+
     <Test>
     Public Sub StartOpensTheWindowAndMakesInitAndDump()
-        Dim program = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "LDC32.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = folder})
+        Dim program = StartProgram()
         Try
-            WaitFor(Function() IO.Directory.Exists("init") AndAlso IO.Directory.Exists("dump") AndAlso WindowNames().Contains("""LDC32 GUI"""))
-            Assert.That(WindowNames(), Does.Contain("""LDC32 GUI"""))
+            Assert.That(Xdotool("search --name ""^LDC32 GUI$"""), [Is].Not.Empty)
             Assert.That(IO.Directory.Exists("init") AndAlso IO.Directory.Exists("dump"))
             Assert.That(program.HasExited, [Is].False)
         Finally
@@ -80,10 +93,19 @@ Public Class Form1Tests
         End Try
     End Sub
 
-    Private Shared Function WindowNames() As String
-        Dim info = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Return info.StandardOutput.ReadToEnd()
-    End Function
+    <Test>
+    Public Sub FileExitEndsTheProgramAndRemovesTheEmptyInitFolder()
+        Dim program = StartProgram()
+        Try
+            Xdotool("search --name ""^LDC32 GUI$"" mousemove --window %1 25 12 click 1 sleep 1 mousemove --window %1 35 40 click 1")
+            Assert.That(program.WaitForExit(20000), "the program did not end")
+            WaitFor(Function() Not IO.Directory.Exists("init"))
+            Assert.That(IO.Directory.Exists("init"), [Is].False)
+            Assert.That(IO.Directory.Exists("dump"))
+        Finally
+            If Not program.HasExited Then program.Kill()
+        End Try
+    End Sub
 
     <Test>
     Public Sub DriveListHoldsEachDriveAndChecksOneAtATime()
@@ -92,15 +114,15 @@ Public Class Form1Tests
         Assert.That(form.CheckedListBox1.Items, [Is].EqualTo(drives))
 
         form.CheckedListBox1.Items.Add("E:\ Removable")
-        Dim mouseDown = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        mouseDown.Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Dim mouseDownOnFirst = Sub() GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        mouseDownOnFirst()
         Assert.That(form.CheckedListBox1.CheckedIndices, [Is].EqualTo({0}))
 
         form.CheckedListBox1.SetItemChecked(form.CheckedListBox1.Items.Count - 1, True)
         Assert.That(form.CheckedListBox1.CheckedIndices, [Is].EqualTo({form.CheckedListBox1.Items.Count - 1}))
 
-        mouseDown.Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-        mouseDown.Invoke(form.CheckedListBox1, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        mouseDownOnFirst()
+        mouseDownOnFirst()
         Assert.That(form.CheckedListBox1.CheckedIndices, [Is].Empty)
     End Sub
 
