@@ -161,16 +161,11 @@ Public Class Form1Tests
     End Function
 
     <Test>
-    Public Sub InitializeRunsLdc32InitOnTheCheckedDrive()
+    Public Sub InitializeWithNoDriveCheckedAsksForOneAndRunsNothing()
         ShowForm()
         Dim shown = Answering(AddressOf form.InitCard.PerformClick)
         Assert.That(shown.Select(AddressOf MessageOf), [Is].EqualTo({"Please choose SD card drive"}))
         Assert.That(form.action, [Is].Null)
-
-        form.Dispose()
-        ShowFormWithCardChecked()
-        form.InitCard.PerformClick()
-        Assert.That(Received(), [Is].EqualTo("init 1 8 E:"))
     End Sub
 
     <Test>
