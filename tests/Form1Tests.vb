@@ -8,8 +8,14 @@ Public Class Form1Tests
     Private folder As String
     Private form As Form1
 
+    ''' <summary>
+    ''' Puts stubs/ on PATH and enables visual styles as the program's start does, which opens the
+    ''' X display before System.Drawing opens and closes its own: on this machine Xvfb may drop a
+    ''' connection made just after another one closed.
+    ''' </summary>
     <OneTimeSetUp>
     Public Sub PutStubsOnPath()
+        Application.EnableVisualStyles()
         Environment.SetEnvironmentVariable("PATH", IO.Path.Combine(Root, "stubs") & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
