@@ -108,19 +108,19 @@ Public Class Form1
             If result <> DialogResult.OK Then Return
 
             Dim sourcefolder As String = String.Join(System.Environment.NewLine, OpenFileDialog1.FileNames)
-            ' The dialog returns the path with the placeholder name attached. "Folder Selection."
-            ' is 17 characters, and the path separator before it makes 18. For example,
+            ' The dialog returns the path with the placeholder name, or the file the user picked,
+            ' attached. Everything from the last path separator on is cut off. For example,
             ' "C:\Games\Folder Selection." becomes "C:\Games".
-            sourcefolder = sourcefolder.Substring(0, sourcefolder.Length - 18)
+            sourcefolder = sourcefolder.Substring(0, sourcefolder.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
             Dim cardlocation As String = CheckedListBox1.CheckedItems(0).ToString()
             cardlocation = cardlocation.Remove(2, Len(cardlocation) - 2)
             ' Quotes keep a source folder containing spaces as one argument. The disc number is
             ' passed exactly as typed.
             action = ("ldc32.exe """ + sourcefolder + """ " + TextBox1.Text + " 8 " + cardlocation)
-            System.Diagnostics.Process.Start("CMD", "/c" + action)
+            Dim tool = System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("CMD", "/c" + action) With {.UseShellExecute = False, .RedirectStandardInput = True})
 
-            My.Computer.Keyboard.SendKeys("{ENTER}", True)
+            tool.StandardInput.WriteLine()
 
         End If
 
@@ -139,7 +139,7 @@ Public Class Form1
 
             End Select
 
-        Else
+        ElseIf TextBox1.Text <> "" Then
 
             MessageBox.Show("Only numerical values between 2 and 255 accepted")
             TextBox1.Clear()
@@ -159,8 +159,8 @@ Public Class Form1
             Dim cardlocation As String = CheckedListBox1.CheckedItems(0).ToString()
             cardlocation = cardlocation.Remove(2, Len(cardlocation) - 2)
             action = ("ldc32.exe dump 0 8 " + cardlocation)
-            System.Diagnostics.Process.Start("CMD", "/c" + action)
-            My.Computer.Keyboard.SendKeys("{ENTER}", True)
+            Dim tool = System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo("CMD", "/c" + action) With {.UseShellExecute = False, .RedirectStandardInput = True})
+            tool.StandardInput.WriteLine()
 
         End If
 

@@ -159,10 +159,11 @@ Public Class Form1Tests
         ShowForm()
         form.CheckedListBox1.Items.Add("E:\ Removable")
         form.CheckedListBox1.SetItemChecked(form.CheckedListBox1.Items.Count - 1, True)
+        form.CheckedListBox1.SelectedIndex = 0
     End Sub
 
     Private Shared Function Received() As String
-        WaitFor(Function() IO.File.Exists("ldc32.log"))
+        WaitFor(Function() IO.File.Exists("ldc32.log") AndAlso New IO.FileInfo("ldc32.log").Length > 0)
         Return IO.File.ReadAllText("ldc32.log").TrimEnd()
     End Function
 
@@ -177,7 +178,6 @@ Public Class Form1Tests
     <Test>
     Public Sub InitializeTakesTheCheckedDriveNotTheSelectedOne()
         ShowFormWithCardChecked()
-        form.CheckedListBox1.SelectedIndex = 0
         form.InitCard.PerformClick()
         Assert.That(Received(), [Is].EqualTo("init 1 8 E:"))
     End Sub
@@ -194,12 +194,18 @@ Public Class Form1Tests
         Assert.That(form.action, [Is].Null)
 
         Dim source = IO.Directory.CreateDirectory(IO.Path.Combine(folder, "My  Games")).FullName
-        Answering(AddressOf form.CopyToCard.PerformClick,
-                  Sub(dialog)
-                      dialog.ActiveControl.Text = IO.Path.Combine(source, "Folder Selection.")
-                      dialog.AcceptButton.PerformClick()
-                  End Sub)
-        Assert.That(Received(), [Is].EqualTo(source & " 7 8 E:"))
+        IO.File.WriteAllText(IO.Path.Combine(source, "a.tap"), "")
+        For Each picked In {"Folder Selection.", "a.tap"}
+            Answering(AddressOf form.CopyToCard.PerformClick,
+                      Sub(dialog)
+                          For Each typed In {source, picked}
+                              dialog.ActiveControl.Text = typed
+                              dialog.AcceptButton.PerformClick()
+                          Next
+                      End Sub)
+            Assert.That(Received(), [Is].EqualTo(source & " 7 8 E:"), picked)
+            IO.File.Delete("ldc32.log")
+        Next
     End Sub
 
     <Test>
