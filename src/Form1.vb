@@ -18,10 +18,7 @@ Public Class Form1
         Dim AboutMsg4 As String = "LDC32.exe binary by Tool Author."
         AboutCaption = "About LDC32 Windows GUI"
 
-        Dim someText = New String() {AboutMsg1, Environment.NewLine, AboutMsg2, Environment.NewLine, AboutMsg3, Environment.NewLine, AboutMsg4}
-        Dim oneText = String.Concat(someText)
-
-        MessageBox.Show(oneText, AboutCaption)
+        MessageBox.Show(String.Concat(AboutMsg1, Environment.NewLine, AboutMsg2, Environment.NewLine, AboutMsg3, Environment.NewLine, AboutMsg4), AboutCaption)
 
     End Sub
 
