@@ -99,7 +99,7 @@ Public Class Form1
             OpenFileDialog1.FileName = "Folder Selection."
             OpenFileDialog1.Title = "Please Select folder"
             OpenFileDialog1.InitialDirectory = "C:"
-            OpenFileDialog1.Multiselect = "false"
+            OpenFileDialog1.Multiselect = False
 
             Dim result = OpenFileDialog1.ShowDialog()
             If result <> DialogResult.OK Then Return
